@@ -336,9 +336,11 @@ Public Class Beziehungen
     End Sub
 
     Private Sub C1Beziehungen_KeyDown(sender As Object, e As KeyEventArgs) Handles C1Beziehungen.KeyDown
+        altpressed = e.Alt
     End Sub
 
     Private Sub C1Beziehungen_KeyUp(sender As Object, e As KeyEventArgs) Handles C1Beziehungen.KeyUp
+        altpressed = False
     End Sub
 
     Public Function Update_Droped_Beziehungen(ByVal DestKey As Integer, ByVal DestType As Integer) As Object
