@@ -37,14 +37,15 @@ Public Class ShowTests
     Public Sub Keeps_the_filter_across_a_reload_and_positions_on_a_relationship()
         Using h As New TestHost
             h.Add("Personal", 1, "Chef")
-            Dim nord = h.Add("Personal", 2, "Abt. Nord")
-            h.Add("Personal", 3, "Abteilung")
+            h.Add("Personal", 2, "Abteilung")
+            Dim nord = h.Add("Personal", 3, "Abt. Nord")
+            h.Add("Personal", 4, "Abt. Süd")
             h.Show()
             h.Grid.Columns("Beschreibung").FilterText = "Abt"
-            Assert.Equal(2, h.Grid.Splits(0).Rows.Count)
+            Assert.Equal(3, h.Grid.Splits(0).Rows.Count)
             h.Control.Refresh_Details(nord)
             Assert.Equal("Abt", h.Grid.Columns("Beschreibung").FilterText)
-            Assert.Equal(2, h.Grid.Splits(0).Rows.Count)
+            Assert.Equal(3, h.Grid.Splits(0).Rows.Count)
             Assert.Equal(nord, h.Grid.Columns("ID").Value)
         End Using
     End Sub
@@ -56,12 +57,13 @@ Public Class ShowTests
             h.Add("Personal", 2, "gültig", temp:=1, tage:=30)
             h.Add("Personal", 3, "läuft ab", temp:=1, tage:=5)
             h.Add("Personal", 4, "abgelaufen", temp:=1, tage:=-3)
+            h.Add("Personal", 5, "in einer Stunde", temp:=1, tage:=1 / 24)
             h.Add("Personal", 5, "vor einer Stunde", temp:=1, tage:=-1 / 24)
             h.Show()
             h.Grid.Refresh()
             Dim colours = From r In h.Grid.Rows.Cast(Of DataGridViewRow)()
                           Select Hex(r.DefaultCellStyle.ForeColor.ToArgb()) & "/" & Hex(r.DefaultCellStyle.BackColor.ToArgb())
-            Assert.Equal({"0/0", "FF006400/0", "FF000000/FFFFD700", "FFFFFFFF/FFB22222", "FFFFFFFF/FFB22222"}, colours)
+            Assert.Equal({"0/0", "FF006400/0", "FF000000/FFFFD700", "FFFFFFFF/FFB22222", "FF000000/FFFFD700", "FFFFFFFF/FFB22222"}, colours)
         End Using
     End Sub
 

@@ -158,8 +158,7 @@ Namespace C1.Win.C1TrueDBGrid
             End Get
             Set(value As Boolean)
                 m_FilterBar = value
-                ColumnHeadersHeight = If(value, 44, 22)
-                ColumnHeadersDefaultCellStyle.Alignment = If(value, DataGridViewContentAlignment.TopLeft, DataGridViewContentAlignment.MiddleLeft)
+                ColumnHeadersHeight = If(value, 56, 22)
             End Set
         End Property
 
@@ -198,7 +197,7 @@ Namespace C1.Win.C1TrueDBGrid
                 Return If(CurrentCell Is Nothing, -1, CurrentCell.RowIndex)
             End Get
             Set(value As Integer)
-                Dim first = MyBase.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+                Dim first = MyBase.Columns.Cast(Of DataGridViewColumn)().FirstOrDefault(Function(c) c.Visible)
                 If value >= 0 AndAlso value < Rows.Count AndAlso first IsNot Nothing Then
                     CurrentCell = Rows(value).Cells(first.Index)
                 End If
@@ -250,7 +249,8 @@ Namespace C1.Win.C1TrueDBGrid
             MyBase.OnPaint(e)
             For Each c In cols
                 Dim r = GetColumnDisplayRectangle(c.Column.Index, False)
-                c.Filter.SetBounds(r.X, ColumnHeadersHeight \ 2, r.Width, ColumnHeadersHeight - ColumnHeadersHeight \ 2)
+                Dim bounds As New Rectangle(r.X, ColumnHeadersHeight - c.Filter.Height, r.Width, c.Filter.Height)
+                If c.Filter.Bounds <> bounds Then c.Filter.Bounds = bounds
                 c.Filter.Visible = FilterBar AndAlso r.Width > 0
             Next
         End Sub
