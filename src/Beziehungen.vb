@@ -225,7 +225,8 @@ Public Class Beziehungen
                 Next
             End If
         Catch ex As Exception
-
+            ' A failed load leaves no rows of the record shown before.
+            C1Beziehungen.DataSource = Nothing
         End Try
 
         Try
@@ -237,10 +238,9 @@ Public Class Beziehungen
         End Try
 
 
-        ' The grid is re-enabled and IsRefreshed is set even when loading threw, because the load
-        ' block catches everything.
+        ' The grid is re-enabled even when loading threw; IsRefreshed is set only when the load succeeded.
         C1Beziehungen.Enabled = True
-        IsRefreshed = True
+        IsRefreshed = C1Beziehungen.DataSource IsNot Nothing
 
         Return Tempwk
     End Function
@@ -419,7 +419,8 @@ Public Class Beziehungen
 
     Private Sub ctxMenuBeziehungen_Opening(sender As Object, e As CancelEventArgs) Handles ctxMenuBeziehungen.Opening
         Try
-            ' Only temporary rows change the enabled state of edit and inactivate.
+            ' Temporary rows lock edit and inactivate for a read-only user; other rows get them back
+            ' as the user's rights give them.
             If Me.C1Beziehungen.Columns("Temp").Value = 1 Then
                 If sec.Check_DataObjectReadonly("TempBeziehung") Then
                     Me.EintragBearbeitenToolStripMenuItem.Enabled = False
@@ -430,6 +431,10 @@ Public Class Beziehungen
                 End If
 
 
+            Else
+                Me.EintragBearbeitenToolStripMenuItem.Enabled = True
+                Me.EintragInaktivierenToolStripMenuItem.Enabled = True
+                sec.Set_Form_Security(Me)
             End If
 
         Catch ex As Exception

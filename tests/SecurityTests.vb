@@ -1,14 +1,18 @@
 Public Class SecurityTests
 
     <Fact>
-    Public Sub Locks_edit_and_inactivate_of_temporary_rows_for_a_read_only_user()
+    Public Sub Locks_edit_and_inactivate_of_temporary_rows_only_for_a_read_only_user()
         TestHost.Sql("INSERT INTO recht VALUES (501, 'TempBeziehung', true), (502, 'TempBeziehung', false)")
         For Each user In {501, 502}
             Using h As New TestHost(user)
                 h.Add("Personal", 7, "befristet", temp:=1, tage:=30)
+                h.Add("Personal", 8, "Chef")
                 h.Show()
                 Assert.Equal(user = 502, h.Menu("Eintrag bearbeiten").Enabled)
                 Assert.Equal(user = 502, h.Menu("Eintrag inaktivieren").Enabled)
+                h.Grid.Bookmark = 1
+                Assert.True(h.Menu("Eintrag bearbeiten").Enabled)
+                Assert.True(h.Menu("Eintrag inaktivieren").Enabled)
             End Using
         Next
     End Sub
