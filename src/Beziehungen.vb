@@ -153,16 +153,13 @@ Public Class Beziehungen
             ' Filtercollection füllen
             For j = 0 To C1Beziehungen.Columns.Count - 1
                 If C1Beziehungen.Columns(j).FilterText.ToString <> "" Then
-                    Dim fc As New Filterclass
                     Try
-                        fc.add(C1Beziehungen.Columns(j).DataField.ToString, C1Beziehungen.Columns(j).FilterText.ToString)
                         filtercollection.Add(New Filterclass(C1Beziehungen.Columns(j).DataField.ToString, C1Beziehungen.Columns(j).FilterText.ToString))
                     Catch ex As Exception
 
                     End Try
                 End If
             Next
-            dt = New DataTable
             Datenklasse.ConnectionString = ConnectionString
             dt = Datenklasse.Get_Beziehungen(Type, KeyValue)
 
@@ -190,8 +187,7 @@ Public Class Beziehungen
             ' Filter wiederherstellen
             For j = 1 To filtercollection.Count
                 Dim k As Integer
-                Dim fc As New Filterclass
-                fc = filtercollection(j)
+                Dim fc As Filterclass = filtercollection(j)
                 For k = 0 To C1Beziehungen.Columns.Count - 1
                     If C1Beziehungen.Columns(k).DataField.ToString = fc.Columname Then
                         C1Beziehungen.Columns(k).FilterText = fc.FilterValue
@@ -307,12 +303,7 @@ Public Class Beziehungen
             Exit Sub
         End If
 
-        Const DIST As Integer = 4
-        Dim r As Boolean = False
-
-        If C1Beziehungen.SelectedRows.Count > 0 Then r = True
-
-        If r Then
+        If C1Beziehungen.SelectedRows.Count > 0 Then
             ' do the drag drop, passing C1Beziehungen as data
             C1Beziehungen.DoDragDrop(C1Beziehungen, DragDropEffects.Move)
         End If
@@ -364,8 +355,7 @@ Public Class Beziehungen
             ' set before it.
             If Me.C1Beziehungen.Columns("Temp").CellValue(e.Row) = 1 Then
                 e.CellStyle.ForeColor = Color.Red
-                Dim t = New DataTable
-                t = Datenklasse.Get_Temporaer_Berechtigung(Me.C1Beziehungen.Columns("ID").CellValue(e.Row))
+                Dim t As DataTable = Datenklasse.Get_Temporaer_Berechtigung(Me.C1Beziehungen.Columns("ID").CellValue(e.Row))
                 Dim datum As Date = t.Rows(0)("Termin")
                 ' Tage is the number of days from now until Termin. For example, a Termin 10 days
                 ' ahead gives DateDiff = -10, and times -1 that is 10. Above My.Settings.Tage the
