@@ -198,16 +198,16 @@ Public Class Beziehungen
 
 
             ' Übergebene TempWk prüfen
-            Dim tempflag As Boolean = False
+            Dim hasCidColumn As Boolean = False
             ' The function returns true only if the table has a CID column and at least one row
             ' has CID = 1. Rows where the comparison throws are ignored, and a failed load returns
             ' false.
-            For Each dr As DataColumn In dt.Columns
-                If dr.ColumnName = "CID" Then
-                    tempflag = True
+            For Each dc As DataColumn In dt.Columns
+                If dc.ColumnName = "CID" Then
+                    hasCidColumn = True
                 End If
             Next
-            If tempflag Then
+            If hasCidColumn Then
                 For Each dr As DataRow In dt.Rows
                     Try
                         If dr("CID") = 1 Then
